@@ -291,7 +291,7 @@ Public Class clsPlaylist
             err_file += "playlist.txt"
         End Try
 
-        If ok > 0 Then
+        If ok > 0 And err_file = "" Then
             Dim st As String = "Write Playlist OK (" + path + ")"
             If err_del = True Then
                 st += vbCrLf + "(you need delete temp folder manualy)"

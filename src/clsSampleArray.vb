@@ -65,14 +65,11 @@ Public Class clsSampleArray
         Return rtn
     End Function
     ''' <summary>
-    ''' Shifts an unsigned 8-bit sample to signed and scales it to the 16-bit range, e.g. &amp;H00
-    ''' -&gt; -32768 and &amp;HFF -&gt; 32512.
+    ''' Stores an unsigned 8-bit sample as it is, the form that D holds (&amp;H80 is silence).
     ''' </summary>
     Public Sub setData8(ByVal index As Long, ByVal v As Byte) ' u=+-1              0 - FF    
         Dim vv As Long
         vv = v
-        vv -= &H80
-        vv *= 256
         setData(index, vv)
     End Sub
     ''' <summary>
@@ -137,7 +134,8 @@ Public Class clsSampleArray
         progress2(-1, -1)
     End Sub
     ''' <summary>
-    ''' Reads an unsigned 16-bit pattern as signed, e.g. &amp;HFFFF -&gt; -1.
+    ''' Reads an unsigned 16-bit pattern as signed and stores its high byte as an unsigned 8-bit
+    ''' sample, e.g. &amp;HFFFF -&gt; -1 -&gt; &amp;H7F.
     ''' </summary>
     Public Sub setData16(ByVal index As Long, ByVal v As ULong) ' +-            0 - FFFF
         Dim vv As Long
@@ -145,22 +143,20 @@ Public Class clsSampleArray
         If 32768 <= vv Then
             vv -= 65536
         End If
-        setData(index, vv)
+        setData(index, Int(vv / 256) + &H80)
     End Sub
     ''' <summary>
-    ''' Reverse of setData8: integer-divide by 256, then offset, e.g. -32768 -&gt; 0.
+    ''' Reverse of setData8: the stored unsigned byte.
     ''' </summary>
     Public Function getData8(ByVal index As Long) As Byte   ' u = +-1         0 - FF                    
         Dim _v8 As Long = getData(index)
-        _v8 \= 256
-        _v8 += &H80
         Return _v8
     End Function
     ''' <summary>
-    ''' Reverse of setData16, e.g. -1 -&gt; 65535.
+    ''' Reverse of setData16: the stored byte as the high byte, e.g. &amp;H7F -&gt; -256 -&gt; &amp;HFF00.
     ''' </summary>
     Public Function getData16(ByVal index As Long) As ULong  ' +-            0 - FFFF
-        Dim _v16 As Long = getData(index)
+        Dim _v16 As Long = (getData(index) - &H80) * 256
         If _v16 < 0 Then
             _v16 += 65536
         End If
@@ -178,14 +174,14 @@ Public Class clsSampleArray
             Dim v As Long
             If i Mod 1024 = 0 Then progress2_step(1)
             v = D(i)
-            v = v \ 256 + &H80
             AA(j) = v
             j += 1
         Next
         progress2(-1, -1)
     End Sub
     ''' <summary>
-    ''' Writes each entry as two little-endian bytes, so AA needs 2 * used bytes from start_index.
+    ''' Writes each unsigned 8-bit entry as the signed 16-bit sample (entry - &amp;H80) * 256, in two
+    ''' little-endian bytes, so AA needs 2 * used bytes from start_index.
     ''' </summary>
     Public Sub Convert16(ByRef AA() As Byte, ByVal start_index As Long)
         Dim j As Long = start_index
@@ -194,7 +190,7 @@ Public Class clsSampleArray
             Dim v As Long
             If i Mod 1024 = 0 Then progress2_step(1)
 
-            v = D(i)
+            v = (D(i) - &H80) * 256
 
             If v < 0 Then
                 v += 65536

@@ -26,7 +26,7 @@ Public Class clsWavFormat
         Dim total As Long = 0
 
         fImportOK = False
-        Dim fs As New System.IO.FileStream(file, IO.FileMode.Open)
+        Dim fs As New System.IO.FileStream(file, IO.FileMode.Open, IO.FileAccess.Read)
         Dim br = New System.IO.BinaryReader(fs)
 
         source.clear()
@@ -36,6 +36,8 @@ Public Class clsWavFormat
         fs.Seek(0, IO.SeekOrigin.End)
         Dim s As Long = fs.Position
         If s <= 0 Then
+            br.Close()
+            fs.Close()
             Return "file error: " + file
         End If
         source.Space(s)
@@ -252,7 +254,7 @@ Public Class clsWavFormat
 
                 ' Both size fields are patched in source before the header copy below, so they
                 ' must come first.
-                source.setData(4, (data_position + samples.getCount * new_sample_block_size_aligned) - 12, 4)
+                source.setData(4, (data_position + samples.getCount * new_sample_block_size_aligned) - 8, 4)
 
                 ' The data chunk's size field is the 4 bytes just before data_position.
                 source.setData(data_position - 4, samples.getCount * new_sample_block_size_aligned, 4)
@@ -263,10 +265,14 @@ Public Class clsWavFormat
                 Next
 
                 s = samples.getCount - 1
-                For z = 0 To s
-                    a(n) = samples.D(z)
-                    n += 1
-                Next
+                If new_bits_per_sample = 16 Then
+                    samples.Convert16(a, n)
+                Else
+                    For z = 0 To s
+                        a(n) = samples.D(z)
+                        n += 1
+                    Next
+                End If
 
                 progress_step(1)
                 br.Write(a)

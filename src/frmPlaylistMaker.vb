@@ -411,13 +411,16 @@ exit_sub:
                         Try
                             ' Only a bare drive letter with an optional trailing backslash is
                             ' accepted, so nothing but the drive reaches the format.com command
-                            ' line. Anything else skips Shell and reports "Format Error".
+                            ' line. Anything else skips format.com and reports "Format Error".
                             If Regex.IsMatch(.s_selected_drive, "^[A-Za-z]:\\?$") Then
                                 S = ""
-                                S = S & "format.com " & .s_selected_drive & " /fs:fat32 /v:ixnotia /q /y"
-                                ' Wait is True, so format.com has exited before ret is tested. Any
+                                S = S & .s_selected_drive & " /fs:fat32 /v:ixnotia /q /y"
+                                ' format.com has exited before its exit code is tested. Any
                                 ' exception also ends in "Format Error".
-                                ret = Shell(S, AppWinStyle.NormalFocus, True)
+                                Using p As Diagnostics.Process = Diagnostics.Process.Start("format.com", S)
+                                    p.WaitForExit()
+                                    ret = p.ExitCode
+                                End Using
                                 If ret = 0 Then
                                     bOK = True
                                 End If
@@ -524,6 +527,7 @@ exit_sub:
 
 
                     files_cnt = 0
+                    Call ClearMessage()
 
                     For i As event_files = event_files.event_poweron To event_files.event_noinput
 
@@ -559,21 +563,29 @@ exit_sub:
                                 S2 = S2 & target
                                 S2 = S2 & """"
 
+                                ' The old file goes first, so only a converted file counts.
+                                File.Delete(target)
                                 Shell(S2, AppWinStyle.MinimizedNoFocus, True)
 
-                                bOK = True
+                                bOK = File.Exists(target)
 
                             Catch ex As Exception
 
                             End Try
-
+                            If Not bOK Then
+                                AddMessage(list_event_files(i) + ": Error: Conv")
+                            End If
 
                         End If
                     Next
 
                     progress(-1, -1)
 
-                    MsgBox("Export Event Files: Done")
+                    If GetMessage() = "" Then
+                        MsgBox("Export Event Files: Done")
+                    Else
+                        MsgBox("Export Event Files: Error" + vbCrLf + GetMessage())
+                    End If
 
 
                 End If

@@ -16,6 +16,7 @@ Public Class ExportTests
     ''' </summary>
     Private Shared Function WavFields(ByVal file As String) As Long()
         Dim d = IO.File.ReadAllBytes(file)
+        Assert.Equal(d.Length - 8, BitConverter.ToInt32(d, 4))
         Dim fields As New List(Of Long)
         Dim pos = 12
         Do
@@ -53,6 +54,17 @@ Public Class ExportTests
                      File.ReadAllText(Path.Combine(dir, "music", "playlist.txt")))
         Assert.False(Directory.Exists(Path.Combine(dir, "temp")))
         Assert.False(fChanged)
+
+        ' 16 bits: each 8-bit sample becomes the signed high byte of a sample.
+        Dim dir16 = NewFolder()
+        f.rb16.Checked = True
+        ChoosingFolder(f.btnExport, f.dialogExport, dir16)
+        f.rb8.Checked = True
+        Dim d8 = File.ReadAllBytes(Path.Combine(dir, "music", "music002.wav"))
+        Dim d16 = File.ReadAllBytes(Path.Combine(dir16, "music", "music002.wav"))
+        Dim n = CInt(WavFields(Path.Combine(dir, "music", "music002.wav"))(4))
+        Assert.Equal({1, 1, 22050, 16, 2 * n}, WavFields(Path.Combine(dir16, "music", "music002.wav")))
+        Assert.Equal(d8.Skip(d8.Length - n).SelectMany(Function(b) {CByte(0), CByte(b Xor &H80)}), d16.Skip(d16.Length - 2 * n))
     End Sub
 
     <Fact>
@@ -74,7 +86,7 @@ Public Class ExportTests
     End Sub
 
     <Fact>
-    Public Sub WavImport_RejectsWhatItCannotRead()
+    Public Sub WavImport_RejectsWhatItCannotReadAndReadsAFileHeldOpen()
         Dim dir = NewFolder()
         Dim good = Tone(dir & "/good.wav", 1, 22050)
         Dim check = Sub(expected As String, change As Action(Of Byte()), length As Integer)
@@ -89,6 +101,9 @@ Public Class ExportTests
         check("File size too small", Sub(d) d(0) = d(0), 1000)
         check("PCM only", Sub(d) d(20) = 3, 4096)
         Assert.False(File.Exists(dir & "/out.wav"))
+        Using held As New FileStream(good, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Assert.Equal("", New clsWavFormat().Import(good, False, 22050, "good.wav"))
+        End Using
     End Sub
 
     <Fact>

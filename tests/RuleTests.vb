@@ -1,5 +1,6 @@
 ''' <summary>
-''' The rules that the jobs rest on: playlist.txt's lines, the sample rate cap and the rounding up.
+''' The rules that the jobs rest on: playlist.txt's lines, the sample rate cap, the rounding up and
+''' the sample buffer's bytes.
 ''' </summary>
 Public Class RuleTests
     <Fact>
@@ -33,5 +34,15 @@ Public Class RuleTests
         Assert.Equal(2UL, get_aligned_value(1000, 512))
         Assert.Equal(2UL, get_aligned_value(1024, 512))
         Assert.Equal(0UL, get_aligned_value(5, 0))
+    End Sub
+
+    <Fact>
+    Public Sub SampleArray_KeepsBytesAndConvertsThem()
+        Dim samples As New clsSampleArray
+        samples.setData8(0, &H10)
+        samples.setData8(1, &HF0)
+        Dim a(1) As Byte
+        samples.Convert8(a, 0)
+        Assert.Equal({CByte(&H10), CByte(&HF0)}, a)
     End Sub
 End Class
