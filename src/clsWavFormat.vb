@@ -47,12 +47,6 @@ Public Class clsWavFormat
 
         fs.Seek(0, IO.SeekOrigin.Begin)
 
-        Dim t1 As Date
-        Dim t2 As Date
-        Dim t As TimeSpan
-
-        t1 = Now
-
         ' Reads 10 KB chunks with one progress step each. The loop ends on an empty read or any
         ' read exception.
         Do
@@ -74,8 +68,6 @@ Public Class clsWavFormat
 
             End Try
         Loop
-        t2 = Now
-        t = t2 - t1
 
         progress2(-1, -1)
 
@@ -88,30 +80,29 @@ Public Class clsWavFormat
             Return "File size too small"
         End If
 
-        Dim plus As ULong
-        Dim dt As String
+        Dim chunk_size As ULong
+        Dim chunk_id As String
         Dim pos As ULong
 
         ' Skips the RIFF id and its size; the form type sits at offset 8.
         pos = 8
 
-        dt = source.get_keyword(pos, 4)
-        If dt <> "WAVE" Then        ' Not RIFF WAVE
+        chunk_id = source.get_keyword(pos, 4)
+        If chunk_id <> "WAVE" Then        ' Not RIFF WAVE
             Return "Not WAVE"
         End If
         pos += 4
         ' Each chunk is a 4-byte id followed by a 4-byte size. The loop ends only at the data
         ' chunk or on a Return.
         Do
-            plus = source.getData(pos + 4, 4)
-            Dim fh As Boolean = False
-            dt = source.get_keyword(pos, 4)
+            chunk_size = source.getData(pos + 4, 4)
+            chunk_id = source.get_keyword(pos, 4)
             pos += 8
-            Select Case dt
+            Select Case chunk_id
                 Case "fmt "
                     ' RIFF chunk bodies are padded to an even length.
-                    If plus Mod 2 Then plus += 1
-                    If (100 < plus Or plus < 16) Then
+                    If chunk_size Mod 2 Then chunk_size += 1
+                    If (100 < chunk_size Or chunk_size < 16) Then
                         Return "Invalid format (1)"
                     End If
                     If source.getData(pos, 2) <> 1 Then    ' if coption not PCM(=1)
@@ -119,8 +110,6 @@ Public Class clsWavFormat
                     End If
                     channels = source.getData(pos + 2, 2)
                     sample_rate = source.getData(pos + 4, 4)
-                    Dim avgspb As ULong = source.getData(pos + 8, 4)
-                    Dim blockalign As ULong = source.getData(pos + 12, 2)
                     bits_per_sample = source.getData(pos + 14, 2)
 
                     If f16 Then
@@ -137,18 +126,18 @@ Public Class clsWavFormat
                     source.setData(pos + 14, new_bits_per_sample, 2)    'new bits per sample 
                     source.setData(pos + 4, getHz(maxHz, sample_rate), 4)     'new sampling rate 
 
-                    Dim old_sample_block_size_aligned As ULong
-                    Dim old_avgspb As ULong
+                    Dim new_bytes_per_second As ULong
+                    Dim new_bits_per_second As ULong
 
-                    old_avgspb = source.getData(pos + 2, 2) * source.getData(pos + 4, 2) * source.getData(pos + 14, 2)
-                    old_sample_block_size_aligned = get_aligned_value(old_avgspb, 8)
-                    source.setData(pos + 8, old_sample_block_size_aligned, 4)
+                    new_bits_per_second = source.getData(pos + 2, 2) * source.getData(pos + 4, 2) * source.getData(pos + 14, 2)
+                    new_bytes_per_second = get_aligned_value(new_bits_per_second, 8)
+                    source.setData(pos + 8, new_bytes_per_second, 4)
 
-                    Dim new_avgspb As ULong
-                    new_avgspb = source.getData(pos + 2, 2) * source.getData(pos + 14, 2)
+                    Dim new_bits_per_block As ULong
+                    new_bits_per_block = source.getData(pos + 2, 2) * source.getData(pos + 14, 2)
                     ' new_sample_block_size_aligned also sizes the data chunk in ExportWav, so it
                     ' must match the value written to the block-align field.
-                    new_sample_block_size_aligned = get_aligned_value(new_avgspb, 8)
+                    new_sample_block_size_aligned = get_aligned_value(new_bits_per_block, 8)
                     source.setData(pos + 12, new_sample_block_size_aligned, 2)
 
 
@@ -158,7 +147,7 @@ Public Class clsWavFormat
                     If sample_rate < 8000 Or sample_rate > 48000 Then        ' range of sampling hz is 8kHz - 48kHz
                         Return "Invalid sampling Hz (" & sample_rate & ")"
                     End If
-                    pos += plus
+                    pos += chunk_size
                 Case "data"
                     ' Everything before data_position is later copied as the output header, so
                     ' extra chunks such as LIST are kept.
@@ -166,24 +155,24 @@ Public Class clsWavFormat
                     If channels = 0 Then
                         Return "No Audio Channels"
                     End If
-                    If plus < 1024 Then
+                    If chunk_size < 1024 Then
                         Return "Not Enough Data"
                     End If
 
-                    ' c is bytes per frame, e.g. stereo 16-bit gives 2 * 2 = 4.
-                    Dim c As ULong = channels
+                    ' Bytes per frame, e.g. stereo 16-bit gives 2 * 2 = 4.
+                    Dim bytes_per_frame As ULong = channels
                     If bits_per_sample = 16 Then
-                        c *= 2
+                        bytes_per_frame *= 2
                     End If
 
-                    If plus Mod c Then
+                    If chunk_size Mod bytes_per_frame Then
                         Return "Not aligned data size"
                     End If
-                    If pos Mod c Then
+                    If pos Mod bytes_per_frame Then
                         Return ("Not aligned file size")
                     End If
 
-                    samples.AddData(source, data_position, plus, bits_per_sample, c, file_source)
+                    samples.AddData(source, data_position, chunk_size, bits_per_sample, bytes_per_frame, file_source)
                     If Not g_ok Then
                         Return ""
                     End If
@@ -198,8 +187,8 @@ Public Class clsWavFormat
                     Exit Do
                 ' Only these chunk ids are skipped; any other id fails the import.
                 Case "DISP", "LIST", "fact"
-                    If plus Mod 2 Then plus += 1
-                    pos += plus
+                    If chunk_size Mod 2 Then chunk_size += 1
+                    pos += chunk_size
                 Case Else
                     Return "Invalid format (2)"
             End Select
