@@ -68,9 +68,7 @@ Public Class clsSampleArray
     ''' Stores an unsigned 8-bit sample as it is, the form that D holds (&amp;H80 is silence).
     ''' </summary>
     Public Sub setData8(ByVal index As Long, ByVal v As Byte) ' u=+-1              0 - FF    
-        Dim vv As Long
-        vv = v
-        setData(index, vv)
+        setData(index, v)
     End Sub
     ''' <summary>
     ''' Appends one byte per frame, stepping through the data by align bytes, so only the first
@@ -82,8 +80,7 @@ Public Class clsSampleArray
         BPS = bits_per_sample / 8
 
         Dim p As ULong = data_position
-        Dim n As ULong = getCount
-        Dim nd As ULong
+        Dim nd As ULong = getCount
 
         progress_step(1)
         ' Progress moves one step per 1024 frames.
@@ -92,7 +89,6 @@ Public Class clsSampleArray
         ' Reserves room for every frame up front so the loop doesn't reallocate.
         Space(used + length / align + 100)
 
-        nd = n
         For i As Integer = 0 To length - 1 Step align
             If i Mod (1024 * align) = 0 Then progress2_step(1)
             Select Case BPS
@@ -149,18 +145,17 @@ Public Class clsSampleArray
     ''' Reverse of setData8: the stored unsigned byte.
     ''' </summary>
     Public Function getData8(ByVal index As Long) As Byte   ' u = +-1         0 - FF                    
-        Dim _v8 As Long = getData(index)
-        Return _v8
+        Return getData(index)
     End Function
     ''' <summary>
     ''' Reverse of setData16: the stored byte as the high byte, e.g. &amp;H7F -&gt; -256 -&gt; &amp;HFF00.
     ''' </summary>
     Public Function getData16(ByVal index As Long) As ULong  ' +-            0 - FFFF
-        Dim _v16 As Long = (getData(index) - &H80) * 256
-        If _v16 < 0 Then
-            _v16 += 65536
+        Dim v As Long = (getData(index) - &H80) * 256
+        If v < 0 Then
+            v += 65536
         End If
-        Return _v16
+        Return v
     End Function
     ''' <summary>
     ''' AA needs room for used bytes starting at start_index.
@@ -171,10 +166,8 @@ Public Class clsSampleArray
         progress2(0, used / 1024 + 1)
 
         For i = 0 To used - 1
-            Dim v As Long
             If i Mod 1024 = 0 Then progress2_step(1)
-            v = D(i)
-            AA(j) = v
+            AA(j) = D(i)
             j += 1
         Next
         progress2(-1, -1)
