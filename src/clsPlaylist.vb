@@ -141,10 +141,6 @@ Public Class clsPlaylist
         Dim ok As Integer
         Dim filename, filename_tmp, filename_out As String
 
-        Dim t_conv As Double = 0
-        Dim t_read As Double = 0
-        Dim t_write As Double = 0
-
         Call modPlaylist.ClearMessage()
 
         For i = 0 To count - 1
@@ -200,7 +196,6 @@ Public Class clsPlaylist
 
                     Dim wav As New ZaldaTro.clsWavFormat
                     Dim msg As String
-                    Dim t1 As Date = Now
                     msg = wav.Import(filename_tmp, f16, maxHz, files(i))
                     ' Each error message is added only while g_ok is still True, so at most one is
                     ' recorded per track.
@@ -211,17 +206,10 @@ Public Class clsPlaylist
 
                     Call modPlaylist.progress2(-1, -1)
 
-                    Dim t2 As Date = Now
-                    t_read += (t2 - t1).TotalSeconds
-                    t_conv += (t2 - t1).TotalSeconds
                     If (g_ok = True) And (msg = "") Then
-                        Dim t1c As Date = Now
                         If wav.ExportWav(filename_out) = True Then
                             exportOK = True
                         End If
-                        Dim t2c As Date = Now
-                        t_write += (t2c - t1c).TotalSeconds
-                        t_conv += (t2c - t1c).TotalSeconds
                         If (g_ok = True) And (exportOK = False) Then
                             g_ok = False
                             Call modPlaylist.AddMessage(files(i) + ": Error: Conv")
@@ -346,17 +334,17 @@ Public Class clsPlaylist
                             line(0) = line(0).Trim
                             line(1) = line(1).Trim
 
-                            Dim number, number2 As Integer
-                            number = -1
-                            number2 = -1
+                            Dim file_number, title_number As Integer
+                            file_number = -1
+                            title_number = -1
                             Try
                                 ' Keys starting with T set a title. Other keys set a file. An
                                 ' empty key throws here, leaves both numbers at -1, and the line
                                 ' is ignored.
                                 If line(0).ToUpper()(0) = "T" Then
-                                    number2 = Val(Mid(line(0), 2))
+                                    title_number = Val(Mid(line(0), 2))
                                 Else
-                                    number = Val(line(0))
+                                    file_number = Val(line(0))
                                 End If
                             Catch ex As Exception
                             End Try
@@ -364,22 +352,22 @@ Public Class clsPlaylist
                             ' The c= line is ignored. The count comes from the highest index seen.
                             If line(0).ToUpper = "C" Then
 
-                            ElseIf (0 < number2) And (number2 <= txt.Length) Then
-                                Call Space(number2)
+                            ElseIf (0 < title_number) And (title_number <= txt.Length) Then
+                                Call Space(title_number)
                                 ' Indexes that are skipped leave gaps with no file or title set.
-                                If count < number2 Then
-                                    count = number2
+                                If count < title_number Then
+                                    count = title_number
                                 End If
                                 ' A title equal to "PLAY n" for that position is stored as empty
                                 ' by set_title.
-                                set_title(number2 - 1, line(1))
-                            ElseIf (0 < number) And (number <= txt.Length) Then
-                                Call Space(number)
-                                If count < number Then
-                                    count = number
+                                set_title(title_number - 1, line(1))
+                            ElseIf (0 < file_number) And (file_number <= txt.Length) Then
+                                Call Space(file_number)
+                                If count < file_number Then
+                                    count = file_number
                                 End If
                                 ' File names are resolved relative to the playlist folder.
-                                set_file(number - 1, path + "/" + line(1))
+                                set_file(file_number - 1, path + "/" + line(1))
                             End If
 
                         End If
