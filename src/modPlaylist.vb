@@ -77,7 +77,7 @@ Module modPlaylist
     End Function
 #End Region
 
-#Region "raw data acss"
+#Region "raw data access"
     ''' <summary>
     ''' An index outside D reads as 0 instead of throwing.
     ''' </summary>
@@ -198,7 +198,6 @@ Module modPlaylist
     Public Function getHz(ByVal max_hz As Long, ByVal current_Hz As Long) As Long
         Dim ret As Long = current_Hz
         Dim temp As Long = current_Hz
-        Dim i As Integer = 1
         While ret > max_hz
             temp = ret
             ret = ret / 2
