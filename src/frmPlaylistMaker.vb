@@ -91,13 +91,13 @@ Public Class frmPlaylistMaker
                 Dim n2 As TreeNode
 
 
-                Dim i3 As event_files
+                Dim ev As event_files
 
 
                 ' This relies on the event_files order: every member from event_poweron to
                 ' event_noinput is listed and exported, and no others.
-                For i3 = event_files.event_poweron To event_files.event_noinput
-                    s = list_event_files(i3)
+                For ev = event_files.event_poweron To event_files.event_noinput
+                    s = list_event_files(ev)
                     If s = "" Then
                         s = "<no file>"
                     Else
@@ -106,12 +106,12 @@ Public Class frmPlaylistMaker
                         bCanExportEvents = True
                         bCanClearEvents = True
                     End If
-                    s = event_title(i3) & ": " & s
+                    s = event_title(ev) & ": " & s
                     n2 = n.Nodes.Add(s)
                     ' Event nodes get tags above 10000 and music nodes get 1..C, so the click
                     ' handlers, which subtract 1, never map an event node onto playlist indexes
                     ' 0..C-1.
-                    n2.Tag = CStr(10000 + i3 + 1)
+                    n2.Tag = CStr(10000 + ev + 1)
                 Next
 
             End With
@@ -269,23 +269,23 @@ exit_sub:
         ' Event nodes (10000 and up) and an index of -1 fall outside this range, so
         ' double-clicking them does nothing.
         If 0 <= index And index < playlist.getCount Then
-            Dim lenght As Integer = 20
+            Dim max_length As Integer = 20
             With frmInput
-                .txtInput.MaxLength = lenght
+                .txtInput.MaxLength = max_length
                 .Clear()
-                .lblTitle.Text = "Title: (max " & lenght & " chars)"
+                .lblTitle.Text = "Title: (max " & max_length & " chars)"
                 .txtInput.Text = playlist.get_title(index)
                 Call .ShowDialog(Me)
 
                 If .fOK Then
                     Dim C As Long = .txtInput.Text.Length
                     Dim S As String = ""
-                    Dim S2 As String
+                    Dim ch As String
                     For i As Integer = 0 To C - 1
-                        S2 = .txtInput.Text(i)
+                        ch = .txtInput.Text(i)
                         ' Every '=' is dropped before storing, so "a=b" is stored as "ab".
-                        If S2 <> "=" Then
-                            S = S & S2
+                        If ch <> "=" Then
+                            S = S & ch
                         End If
                     Next
                     playlist.set_title(index, S)
@@ -544,28 +544,28 @@ exit_sub:
                             Dim target As String = path & "\voice\" & event_target_files(i) & ".wav"
 
                             Try
-                                Dim S2 As String
+                                Dim cmd As String
 
-                                S2 = ""
-                                S2 = S2 & """"
-                                S2 = S2 & My.Application.Info.DirectoryPath
-                                S2 = S2 & "\ffmpeg.exe"
-                                S2 = S2 & """"
+                                cmd = ""
+                                cmd = cmd & """"
+                                cmd = cmd & My.Application.Info.DirectoryPath
+                                cmd = cmd & "\ffmpeg.exe"
+                                cmd = cmd & """"
 
-                                S2 = S2 & " -y -i "
-                                S2 = S2 & """"
-                                S2 = S2 & list_event_files(i)
-                                S2 = S2 & """"
+                                cmd = cmd & " -y -i "
+                                cmd = cmd & """"
+                                cmd = cmd & list_event_files(i)
+                                cmd = cmd & """"
                                 ' Output is mono, 22050 Hz and signed 16-bit, regardless of rb16
                                 ' and txtMaxHz.
-                                S2 = S2 & " -ac 1 -ar 22050 -sample_fmt s16 "
-                                S2 = S2 & """"
-                                S2 = S2 & target
-                                S2 = S2 & """"
+                                cmd = cmd & " -ac 1 -ar 22050 -sample_fmt s16 "
+                                cmd = cmd & """"
+                                cmd = cmd & target
+                                cmd = cmd & """"
 
                                 ' The old file goes first, so only a converted file counts.
                                 File.Delete(target)
-                                Shell(S2, AppWinStyle.MinimizedNoFocus, True)
+                                Shell(cmd, AppWinStyle.MinimizedNoFocus, True)
 
                                 bOK = File.Exists(target)
 
