@@ -220,10 +220,10 @@ Public Class clsWavFormat
             End Try
 
             Dim f As IO.FileStream
-            Dim br As IO.BinaryWriter
+            Dim bw As IO.BinaryWriter
             Try
                 f = New IO.FileStream(file, IO.FileMode.CreateNew)
-                br = New IO.BinaryWriter(f)
+                bw = New IO.BinaryWriter(f)
             Catch ex0 As Exception
                 g_ok = False
                 AddMessage(file + ": File Create Error")
@@ -264,13 +264,13 @@ Public Class clsWavFormat
                 End If
 
                 progress_step(1)
-                br.Write(a)
+                bw.Write(a)
                 rtn = True
             Catch ex As Exception
 
             End Try
             Try
-                br.Close()
+                bw.Close()
             Catch ex As Exception
 
             End Try
