@@ -27,14 +27,14 @@ Public Class frmSelectUSBdisk
             For Each str In System.Environment.GetLogicalDrives()
                 Dim di As DriveInfo = New DriveInfo(str)
                 If di.DriveType = IO.DriveType.Removable Then
-                    Dim td As String = ""
-                    Dim tsize As Long = 0
+                    Dim volume_label As String = ""
+                    Dim size_mb As Long = 0
                     ' A drive that throws here, such as a reader with no media, is skipped. names
                     ' and sizes only grow on success, so they stay in step with the list items.
                     Try
-                        td = di.VolumeLabel
+                        volume_label = di.VolumeLabel
                         ' Size in whole megabytes, e.g. 8,000,000,000 bytes gives 7629.
-                        tsize = di.TotalSize() / 1024 / 1024
+                        size_mb = di.TotalSize() / 1024 / 1024
 
                         Dim drivename As String = di.Name
                         ' Drops the trailing backslash, so "E:\" becomes "E:".
@@ -42,12 +42,12 @@ Public Class frmSelectUSBdisk
                             drivename = Mid(drivename, 1, drivename.Length - 1)
                         End If
 
-                        .Items.Add(drivename + " " + td + " (" + CStr(tsize) + " MBytes)")
+                        .Items.Add(drivename + " " + volume_label + " (" + CStr(size_mb) + " MBytes)")
 
                         ReDim Preserve names(i)
                         ReDim Preserve sizes(i)
                         names(i) = drivename
-                        sizes(i) = tsize
+                        sizes(i) = size_mb
 
                         i += 1
                     Catch ex As Exception
